@@ -52,7 +52,7 @@ Public Class Form1
     Sub Online()
         Try
             ' This only resolves the name, so success does not show the web server answers.
-            Dim host_info As IPHostEntry = System.Net.Dns.GetHostEntry("www.routescan.example")
+            Dim host_info As IPHostEntry = System.Net.Dns.GetHostEntry(My.Settings.RouteScanHost)
             StatusBar2.Text = "Connected"
         Catch ex As Sockets.SocketException
             StatusBar2.Text = "Disconnected"
@@ -62,7 +62,7 @@ Public Class Form1
     End Sub
     Sub Internet()
         Try
-            Dim myRequest As System.Net.HttpWebRequest = System.Net.WebRequest.Create("http://www.routescan.example")
+            Dim myRequest As System.Net.HttpWebRequest = System.Net.WebRequest.Create(My.Settings.RouteScanUrl)
             myRequest.MaximumAutomaticRedirections = 1
             myRequest.Credentials = System.Net.CredentialCache.DefaultCredentials
             ' GetResponse throws WebException on an error status or on more than one redirect, and
@@ -94,7 +94,7 @@ Public Class Form1
     End Sub
     Private Function OpenInternetCon() As Boolean
         Try
-            Dim myRequest As System.Net.HttpWebRequest = System.Net.WebRequest.Create("http://www.routescan.example")
+            Dim myRequest As System.Net.HttpWebRequest = System.Net.WebRequest.Create(My.Settings.RouteScanUrl)
             myRequest.MaximumAutomaticRedirections = 1
             myRequest.Credentials = System.Net.CredentialCache.DefaultCredentials
             Dim myResponse As System.Net.HttpWebResponse = myRequest.GetResponse()
@@ -108,7 +108,7 @@ Public Class Form1
     End Function
     Private Function QuickInternetCheck() As Boolean
         Try
-            Dim host_info As IPHostEntry = System.Net.Dns.GetHostEntry("www.routescan.example")
+            Dim host_info As IPHostEntry = System.Net.Dns.GetHostEntry(My.Settings.RouteScanHost)
             QuickInternetCheck = True
         Catch ex As Sockets.SocketException
             QuickInternetCheck = False

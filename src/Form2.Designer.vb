@@ -35,7 +35,7 @@ Partial Class Form2
         Me.WebBrowser1.Location = New System.Drawing.Point(0, 0)
         Me.WebBrowser1.Name = "WebBrowser1"
         Me.WebBrowser1.Size = New System.Drawing.Size(240, 268)
-        Me.WebBrowser1.Url = New System.Uri("http://www.routescan.example/app/vs/livescanners/notscannedexaminer.aspx")
+        Me.WebBrowser1.Url = New System.Uri(My.Settings.NotScannedPage)
         '
         'MenuItem1
         '

@@ -38,7 +38,7 @@ Public Class audit
     Private Sub databasedataread()
         'READ THE DATABASE TABLE TO GET DATA IN A DATAREADER.
         'START BY DECLARING THE OBJECTS FOR THE DATABASE CONNECTION' 
-        Dim strSource As String = "Data Source=sqlhost.example;Initial Catalog=scannerdb;Persist Security Info=True;User ID=<db-user>;Password=<db-password>"
+        Dim strSource As String = My.Settings.AuditConnectionString
         Dim cnnDB As SqlConnection = New SqlConnection(strSource)
         Dim cmdSelect As SqlCommand = New SqlCommand()
         'EXTRACT THE DATA AND ALSO HANDLE POSSIBLE ERRORS.' 
@@ -85,7 +85,7 @@ Public Class audit
         Dim CatchTime As String = TimeData.Text
         'INSERT DATA TO SQLSERVER DATABASE TABLE.' 
         'FIRST INSTANTIATE CONNECTION OBJECT AND COMMAND OBJECT AS BEFORE.'
-        Dim strSource As String = "Data Source=sqlhost.example;Initial Catalog=scannerdb;Persist Security Info=True;User ID=<db-user>;Password=<db-password>"
+        Dim strSource As String = My.Settings.AuditConnectionString
         Dim cnnDB As SqlConnection = New SqlConnection(strSource)
         Dim cmdInsertData As SqlCommand = New SqlCommand()
         'CONSTRUCT THE INSERT COMMAND TEXT THEN EXECUTE THE INSERT COMMAND WITH: ExecuteNonQuery().
@@ -383,7 +383,7 @@ Public Class audit
             Dim host As System.Net.IPHostEntry
             ' Only a SocketException from the name lookup marks the device offline. Other
             ' exceptions are not caught here.
-            host = System.Net.Dns.GetHostEntry("www.routehost.example")
+            host = System.Net.Dns.GetHostEntry(My.Settings.RouteHost)
             StatusBar1.Text = online1
         Catch ex As System.Net.Sockets.SocketException      'WHEN THE HOST CAN NOT BE REACHED THE STATUS GOES OFFLINE'
             StatusBar1.Text = offline1

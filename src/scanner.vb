@@ -50,7 +50,7 @@ Public Class scanner
     End Sub
 
     Private Sub databasedataread()
-        Dim connection As New SqlClient.SqlConnection("Data Source=sqlserver.example;Initial Catalog=ScannerDb;Persist Security Info=True;User ID=scanner_user;Password=<password>")
+        Dim connection As New SqlClient.SqlConnection(My.Settings.ScannerConnectionString)
 
         Dim sqlCommand As New SqlClient.SqlCommand
 
@@ -108,7 +108,7 @@ Public Class scanner
         drw = DrawData.Text
         dmg = CStr(DamageComboBox.SelectedItem)
         pedestalId = PedId.Text
-        Dim connection As New SqlClient.SqlConnection("Data Source=sqlserver.example;Initial Catalog=ScannerDb;Persist Security Info=True;User ID=scanner_user;Password=<password>")
+        Dim connection As New SqlClient.SqlConnection(My.Settings.ScannerConnectionString)
         Dim sqlCommand As New SqlClient.SqlCommand
         Dim RowsAffected As Integer
         ' RETURN is a T-SQL reserved word and needs the brackets. The tab in the column list is
@@ -489,7 +489,7 @@ Public Class scanner
     ''' </summary>
     Private Function QuickInternetCheck() As Boolean
         Try
-            Dim ipEntry As IPHostEntry = Dns.GetHostEntry("www.scannerservice.example")
+            Dim ipEntry As IPHostEntry = Dns.GetHostEntry(My.Settings.ScannerServiceHost)
             Return True
         Catch ex As Sockets.SocketException
             Return False
