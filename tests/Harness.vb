@@ -77,6 +77,17 @@ Public Module Harness
         Loop
     End Sub
 
+    '''<summary>Runs the action with one setting changed, then puts the setting back.</summary>
+    Public Sub WithSetting(ByVal name As String, ByVal value As String, ByVal action As Action)
+        Dim kept As Object = Settings(name)
+        Settings(name) = value
+        Try
+            action()
+        Finally
+            Settings(name) = kept
+        End Try
+    End Sub
+
     Public Sub Scan(ByVal barcode As String)
         Scans.Add(barcode)
     End Sub

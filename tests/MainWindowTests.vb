@@ -42,15 +42,8 @@ Public Class MainWindowTests
             main.MenuItem1.PerformClick()
             Assert.Equal("Connected", main.StatusBar2.Text)
             Assert.Single(OpenForms(Of scanner)()).Close()
-            Dim host As String = Settings.RouteScanHost, url As String = Settings.RouteScanUrl
-            Settings("RouteScanHost") = "nohost.invalid"
-            Settings("RouteScanUrl") = "http://127.0.0.1:9/"
-            Try
-                main.MenuItem1.PerformClick()
-            Finally
-                Settings("RouteScanHost") = host
-                Settings("RouteScanUrl") = url
-            End Try
+            WithSetting("RouteScanHost", "nohost.invalid",
+                Sub() WithSetting("RouteScanUrl", "http://127.0.0.1:9/", Sub() main.MenuItem1.PerformClick()))
             Assert.Equal("Can't Connect to Internet", main.StatusBar2.Text)
             Assert.Empty(OpenForms(Of scanner)())
         End Using
@@ -60,13 +53,7 @@ Public Class MainWindowTests
     Public Sub NotScannedPageOpensOnItsAddressAndCloses()
         ' Mono has no browser engine here, so the page stays blank and the address can't be read
         ' back; an address that is no URI shows that the page takes the one in the settings.
-        Dim address As String = Settings.NotScannedPage
-        Settings("NotScannedPage") = "no address"
-        Try
-            Assert.Throws(Of UriFormatException)(Function() New Form2())
-        Finally
-            Settings("NotScannedPage") = address
-        End Try
+        WithSetting("NotScannedPage", "no address", Sub() Assert.Throws(Of UriFormatException)(Function() New Form2()))
         Dim page As New Form2()
         page.Show()
         Assert.Equal("Not Scanned", page.Text)
