@@ -44,7 +44,12 @@ Public Module Harness
         Dim program As String = Directory.GetFiles(Path.Combine(root, "stubs", "ServerStandIn", "bin"), "ServerStandIn.dll", SearchOption.AllDirectories)(0)
         Dim database As String = Path.Combine(Path.GetTempPath(), "pelrilin-tests-" & Guid.NewGuid().ToString("N") & ".db")
         Server = Process.Start(New ProcessStartInfo("dotnet", """" & program & """ 1433 8080 """ & database & """") With {.UseShellExecute = False})
-        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Server.Kill()
+        AddHandler AppDomain.CurrentDomain.DomainUnload,
+            Sub()
+                Server.Kill()
+                Server.WaitForExit()
+                File.Delete(database)
+            End Sub
         WaitFor(Function() Listening(1433) AndAlso Listening(8080))
         Dim answering As New Thread(AddressOf AnswerMessageBoxes)
         answering.IsBackground = True
