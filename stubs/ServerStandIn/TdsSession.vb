@@ -1,6 +1,6 @@
 ' Stand-in for the company's SQL Server: as much TDS 7.4 (MS-TDS) as the forms' SqlClient calls
 ' need. PRELOGIN answers that encryption is not supported, LOGIN7 takes any login, and RPC
-' sp_executesql (or a plain SQL batch) runs its statement text unchanged on SQLite.
+' sp_executesql runs its statement text unchanged on SQLite.
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.IO
@@ -10,9 +10,8 @@ Imports Microsoft.Data.Sqlite
 
 Friend Class TdsSession
 
-    Private Const PreLogin As Byte = &H12, Login7 As Byte = &H10, Rpc As Byte = &H3, SqlBatch As Byte = &H1
-    Private Const Attention As Byte = &H6, TabularResult As Byte = &H4
-    Private Const DoneMore As Integer = &H1, DoneError As Integer = &H2, DoneCount As Integer = &H10, DoneAttention As Integer = &H20
+    Private Const PreLogin As Byte = &H12, Login7 As Byte = &H10, Rpc As Byte = &H3, TabularResult As Byte = &H4
+    Private Const DoneMore As Integer = &H1, DoneError As Integer = &H2, DoneCount As Integer = &H10
     ' SQL_Latin1_General_CP1_CI_AS
     Private Shared ReadOnly Collation As Byte() = {&H9, &H4, &HD0, &H0, &H34}
 
@@ -31,12 +30,7 @@ Friend Class TdsSession
             Select Case type
                 Case PreLogin : session.AnswerPreLogin()
                 Case Login7 : session.AnswerLogin(message)
-                Case Rpc : session.Execute(message, True)
-                Case SqlBatch : session.Execute(message, False)
-                Case Attention
-                    Dim tokens As New TokenWriter()
-                    tokens.Done(&HFD, DoneAttention, 0, 0)
-                    session.Send(tokens.ToArray())
+                Case Rpc : session.Execute(message)
             End Select
             message = session.ReadMessage(type)
         Loop
@@ -116,29 +110,23 @@ Friend Class TdsSession
     End Sub
 
     ' An RPC is sp_executesql: the statement, the parameter declarations, then the named values.
-    Private Sub Execute(ByVal message As Byte(), ByVal isRpc As Boolean)
+    Private Sub Execute(ByVal message As Byte())
         Dim pos As Integer = BitConverter.ToInt32(message, 0)
-        Dim text As String
+        Dim text As String = Nothing
         Dim values As New Dictionary(Of String, String)
         Dim tokens As New TokenWriter()
-        Dim doneToken As Byte = If(isRpc, CByte(&HFE), CByte(&HFD))
         Try
-            If isRpc Then
-                Dim nameLength As Integer = BitConverter.ToUInt16(message, pos)
-                pos += If(nameLength = &HFFFF, 4, 2 + nameLength * 2) + 2
-                Dim index As Integer = 0
-                text = Nothing
-                Do While pos < message.Length
-                    Dim name As String = Encoding.Unicode.GetString(message, pos + 1, message(pos) * 2)
-                    pos += 1 + message(pos) * 2
-                    Dim value As String = ReadValue(message, pos)
-                    If index = 0 Then text = value
-                    If index >= 2 Then values(name) = value
-                    index += 1
-                Loop
-            Else
-                text = Encoding.Unicode.GetString(message, pos, message.Length - pos)
-            End If
+            Dim nameLength As Integer = BitConverter.ToUInt16(message, pos)
+            pos += If(nameLength = &HFFFF, 4, 2 + nameLength * 2) + 2
+            Dim index As Integer = 0
+            Do While pos < message.Length
+                Dim name As String = Encoding.Unicode.GetString(message, pos + 1, message(pos) * 2)
+                pos += 1 + message(pos) * 2
+                Dim value As String = ReadValue(message, pos)
+                If index = 0 Then text = value
+                If index >= 2 Then values(name) = value
+                index += 1
+            Loop
             Dim count As Long = 0
             Dim isSelect As Boolean
             Using connection As New SqliteConnection(ConnectionString)
@@ -162,48 +150,29 @@ Friend Class TdsSession
                     End Using
                 End Using
             End Using
-            If isRpc Then
-                tokens.Done(&HFF, DoneMore Or DoneCount, If(isSelect, &HC1, &HC3), count)
-                tokens.Token(&H79, BitConverter.GetBytes(0), False)
-                tokens.Done(&HFE, 0, &HE0, 0)
-            Else
-                tokens.Done(&HFD, DoneCount, If(isSelect, &HC1, &HC3), count)
-            End If
+            tokens.Done(&HFF, DoneMore Or DoneCount, If(isSelect, &HC1, &HC3), count)
+            tokens.Token(&H79, BitConverter.GetBytes(0), False)
+            tokens.Done(&HFE, 0, &HE0, 0)
         Catch ex As Exception When TypeOf ex Is SqliteException OrElse TypeOf ex Is NotSupportedException
             tokens = New TokenWriter()
             tokens.Error(ex.Message)
-            tokens.Done(doneToken, DoneError, 0, 0)
+            tokens.Done(&HFE, DoneError, 0, 0)
         End Try
         Send(tokens.ToArray())
     End Sub
 
     ' A parameter's status and TYPE_INFO, then its value as text (Nothing for NULL). Only the
-    ' Unicode strings that the forms send are taken.
+    ' NVARCHAR values up to 4000 characters that the forms send are taken.
     Private Shared Function ReadValue(ByVal message As Byte(), ByRef pos As Integer) As String
         Dim type As Byte = message(pos + 1)
-        If type <> &HE7 AndAlso type <> &HEF Then Throw New NotSupportedException("Parameter type 0x" & type.ToString("X2") & " is not supported")
         Dim maxLength As Integer = BitConverter.ToUInt16(message, pos + 2)
+        If type <> &HE7 OrElse maxLength = &HFFFF Then Throw New NotSupportedException("Only NVARCHAR(4000) parameters are supported")
         pos += 9
-        If maxLength <> &HFFFF Then
-            Dim length As Integer = BitConverter.ToUInt16(message, pos)
-            pos += 2
-            If length = &HFFFF Then Return Nothing
-            pos += length
-            Return Encoding.Unicode.GetString(message, pos - length, length)
-        End If
-        ' PLP: total length, then chunks up to a zero-length one.
-        Dim total As ULong = BitConverter.ToUInt64(message, pos)
-        pos += 8
-        If total = ULong.MaxValue Then Return Nothing
-        Dim value As New StringBuilder()
-        Dim chunk As Integer = BitConverter.ToInt32(message, pos)
-        Do While chunk > 0
-            value.Append(Encoding.Unicode.GetString(message, pos + 4, chunk))
-            pos += 4 + chunk
-            chunk = BitConverter.ToInt32(message, pos)
-        Loop
-        pos += 4
-        Return value.ToString()
+        Dim length As Integer = BitConverter.ToUInt16(message, pos)
+        pos += 2
+        If length = &HFFFF Then Return Nothing
+        pos += length
+        Return Encoding.Unicode.GetString(message, pos - length, length)
     End Function
 
     Private Class TokenWriter
