@@ -9,7 +9,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub StartShowsDisconnectedThenFirstTickConnects()
         Using main As New Form1()
-            main.Timer1.Interval = 100
+            main.Timer1.Interval = 1000
             main.Show()
             Assert.Equal("Ez Delivery", main.Text)
             Assert.Equal("Disconnected", main.StatusBar2.Text)
