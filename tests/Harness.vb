@@ -149,6 +149,15 @@ Public Module Harness
         Sql("INSERT INTO livescannerdata (basedraw_id, drw, fulladdress, DeliveryDate, ServerTime, PedId, location) VALUES (@p0, '7', '100 Main St', '2026-12-14', '10:30', 'P-9', 'North lot')", barcode)
     End Sub
 
+    '''<summary>Adds a delivery under a new barcode, scans it and waits for the lookup's draw.</summary>
+    Public Function ScanDelivery(ByVal drawBox As TextBox) As String
+        Dim barcode As String = NewBarcode()
+        AddDelivery(barcode)
+        Scan(barcode)
+        Assert.True(WaitFor(Function() drawBox.Text <> ""))
+        Return barcode
+    End Function
+
     Private Class ScanInput
         Inherits TextReader
 

@@ -14,20 +14,12 @@ Public Class ScannerTests
         Return form.MenuItem1.Text & "/" & form.MenuItem3.Text
     End Function
 
-    Private Shared Function ScanDelivery(ByVal form As scanner) As String
-        Dim barcode As String = NewBarcode()
-        AddDelivery(barcode)
-        Scan(barcode)
-        Assert.True(WaitFor(Function() form.DrawData.Text <> ""))
-        Return barcode
-    End Function
-
     <Fact>
     Public Sub ScanLooksUpAndSaveRecordsTheReturn()
         Dim form As New scanner()
         form.Show()
         Assert.Equal("/CLOSE", Menu(form))
-        Dim barcode As String = ScanDelivery(form)
+        Dim barcode As String = ScanDelivery(form.DrawData)
         Assert.Equal({barcode, "2026-12-14", "10:30", "North lot", "100 Main St", "7", "", "P-9"}, Boxes(form))
         Assert.Equal("/CANCEL", Menu(form))
         form.ReturnData.Text = "2"
@@ -81,7 +73,7 @@ Public Class ScannerTests
     Public Sub FailedSaveKeepsTheEntriesForAnotherSave()
         Dim form As New scanner()
         form.Show()
-        Dim barcode As String = ScanDelivery(form)
+        Dim barcode As String = ScanDelivery(form.DrawData)
         form.ReturnData.Text = "4"
         WithSetting("ScannerConnectionString", "Data Source=127.0.0.1,9;Connect Timeout=2", Sub() form.MenuItem1.PerformClick())
         Assert.Equal(barcode, form.BarcodeData.Text)
