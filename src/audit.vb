@@ -225,6 +225,8 @@ Public Class audit
             Return
         End If
         Try
+            ' The handler from the last read is removed first, so it stays attached once.
+            RemoveHandler myReader.ReadNotify, myReadNotifyHander
             AddHandler myReader.ReadNotify, myReadNotifyHander
             ' Submit a read.
             myReader.Actions.Read(myReaderData)

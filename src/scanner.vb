@@ -297,7 +297,8 @@ Public Class scanner
             Exit Sub
         End If
         Try
-            ' Subscribe to ReadNotify Event
+            ' Subscribe to ReadNotify Event, once: the handler from the last read is removed first
+            RemoveHandler MyReader.ReadNotify, MyReadNotifyHander
             AddHandler MyReader.ReadNotify, MyReadNotifyHander
 
             ' Submit a read, as long as the reader is enabled this read will remain active.

@@ -20,6 +20,8 @@ Public Class AuditTests
         form.Show()
         Assert.Equal("/CLOSE", Menu(form))
         Dim barcode As String = ScanDelivery(form.DrawData)
+        ' The read submitted after the scan keeps one ReadNotify handler, so the next scan is handled once.
+        Assert.Single(CType(Field(Field(form, "myReader"), "ReadNotifyEvent"), EventHandler).GetInvocationList())
         Assert.Equal({barcode, "2026-12-14", "10:30", "North lot", "100 Main St", "7", ""}, Boxes(form))
         Assert.Equal("Connected", form.StatusBar1.Text)
         Assert.Equal("/CANCEL", Menu(form))

@@ -20,6 +20,8 @@ Public Class ScannerTests
         form.Show()
         Assert.Equal("/CLOSE", Menu(form))
         Dim barcode As String = ScanDelivery(form.DrawData)
+        ' The read submitted after the scan keeps one ReadNotify handler, so the next scan is handled once.
+        Assert.Single(CType(Field(Field(form, "MyReader"), "ReadNotifyEvent"), EventHandler).GetInvocationList())
         Assert.Equal({barcode, "2026-12-14", "10:30", "North lot", "100 Main St", "7", "", "P-9"}, Boxes(form))
         Assert.Equal("/CANCEL", Menu(form))
         form.ReturnData.Text = "2"

@@ -107,7 +107,6 @@ Namespace Symbol.Barcode
 
         Friend Shared ReadOnly Enabled As New List(Of Reader)
         Private Shared LineThread As Thread
-        Private Handlers As EventHandler
         Private Completed As ReaderData
         Friend Pending As ReaderData
         Friend Context As SynchronizationContext
@@ -118,23 +117,14 @@ Namespace Symbol.Barcode
 
         Public ReadOnly Property Actions As ReaderActions
 
-        ' Adding a handler that is already attached changes nothing, so one scan is handled once.
-        Public Custom Event ReadNotify As EventHandler
-            AddHandler(ByVal value As EventHandler)
-                If Handlers Is Nothing OrElse Array.IndexOf(Handlers.GetInvocationList(), value) < 0 Then
-                    Handlers = CType([Delegate].Combine(Handlers, value), EventHandler)
-                End If
-            End AddHandler
-            RemoveHandler(ByVal value As EventHandler)
-                Handlers = CType([Delegate].Remove(Handlers, value), EventHandler)
-            End RemoveHandler
-            RaiseEvent(ByVal sender As Object, ByVal e As EventArgs)
-                If Handlers IsNot Nothing Then Handlers(sender, e)
-            End RaiseEvent
-        End Event
+        ' A plain event: a handler added twice runs twice for one scan.
+        Public Event ReadNotify As EventHandler
 
+        ' Each completed read is handed out once; a second call for it gets Nothing.
         Public Function GetNextReaderData() As ReaderData
-            Return Completed
+            Dim data As ReaderData = Completed
+            Completed = Nothing
+            Return data
         End Function
 
         Public Sub Dispose() Implements IDisposable.Dispose
