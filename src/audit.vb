@@ -55,22 +55,34 @@ Public Class audit
             ' If several rows match, the last one wins. If none match, the fields keep their
             ' earlier values.
             While dataReader.Read()
-                'Cast the data into STRING type.' 
-                DateData.Text = CType(dataReader("DeliveryDate"), String)
-                TimeData.Text = CType(dataReader("ServerTime"), String)
-                LocationData.Text = CType(dataReader("location"), String)
+                'Cast the data into STRING type; a NULL column gives an empty field.'
+                DateData.Text = dataReader("DeliveryDate").ToString()
+                TimeData.Text = dataReader("ServerTime").ToString()
+                LocationData.Text = dataReader("location").ToString()
                 ' Filling DrawData raises DrawData_TextChanged, so the menu captions update as the
                 ' lookup fills in fields.
-                DrawData.Text = CType(dataReader("drw"), String)
-                AddressData.Text = CType(dataReader("fulladdress"), String)
+                DrawData.Text = dataReader("drw").ToString()
+                AddressData.Text = dataReader("fulladdress").ToString()
             End While
-            cnnDB.Close()
 
+        ' A failed lookup says why and empties the looked-up fields, so nothing of an earlier
+        ' delivery can be saved with this barcode; the empty DrawData offers READ AGAIN.
         Catch sqlError As SqlException
             Dim sqlEX As SqlException = sqlError
+            MessageBox.Show(sqlEX.Message, "databasedataread")
+            For Each box As TextBox In {DateData, TimeData, LocationData, DrawData, AddressData}
+                box.Text = ""
+            Next
 
         Catch ex As DataException
             Dim dataError As DataException = ex
+            MessageBox.Show(dataError.Message, "databasedataread")
+            For Each box As TextBox In {DateData, TimeData, LocationData, DrawData, AddressData}
+                box.Text = ""
+            Next
+        Finally
+            ' Closing the connection also closes the data reader, on every path.
+            cnnDB.Close()
         End Try
 
     End Sub
@@ -104,13 +116,17 @@ Public Class audit
             Dim intRetVal As Integer = cmdInsertData.ExecuteNonQuery()
             cnnDB.Close()
             ' The fields are cleared only after the insert succeeds. On a SqlException they stay
-            ' filled, so SAVE can be pressed again.
+            ' filled, so SAVE can be pressed again, and a message says the audit was not saved.
             ClearText()
         Catch sqlError As SqlException
             Dim sqlEX As SqlException = sqlError
+            MessageBox.Show(sqlEX.Message, "sqldatasave")
 
         Catch ex As DataException
             Dim dataError As DataException = ex
+            MessageBox.Show(dataError.Message, "sqldatasave")
+        Finally
+            cnnDB.Close()
         End Try
     End Sub
 

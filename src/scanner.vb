@@ -70,24 +70,33 @@ Public Class scanner
             While SQLreader.Read()
 
 
-                ' A NULL column makes CStr throw, and the general catch ends the read with only
-                ' the earlier boxes filled.
-                DateData.Text = CStr(SQLreader("DeliveryDate"))
-                TimeData.Text = CStr(SQLreader("ServerTime"))
-                LocationData.Text = CStr(SQLreader("location"))
+                ' A NULL column reads as an empty box.
+                DateData.Text = SQLreader("DeliveryDate").ToString()
+                TimeData.Text = SQLreader("ServerTime").ToString()
+                LocationData.Text = SQLreader("location").ToString()
                 ' Setting DrawData raises its TextChanged, which re-runs TextBoxesValidation.
-                DrawData.Text = CStr(SQLreader("drw"))
-                AddressData.Text = CStr(SQLreader("fulladdress"))
-                PedId.Text = CStr(SQLreader("PedId"))
+                DrawData.Text = SQLreader("drw").ToString()
+                AddressData.Text = SQLreader("fulladdress").ToString()
+                PedId.Text = SQLreader("PedId").ToString()
             End While
 
-            connection.Close()
-
+        ' A failed lookup says why and empties the looked-up boxes, so nothing of an earlier
+        ' delivery stays beside this barcode; the empty DrawData offers READ AGAIN.
         Catch ex As SqlException
             Dim SQLerror As SqlException = ex
+            MessageBox.Show(SQLerror.Message, "databasedataread")
+            For Each box As TextBox In {DateData, TimeData, LocationData, DrawData, AddressData, PedId}
+                box.Text = ""
+            Next
         Catch ex As Exception
             Dim generalerror As Exception = ex
-
+            MessageBox.Show(generalerror.Message, "databasedataread")
+            For Each box As TextBox In {DateData, TimeData, LocationData, DrawData, AddressData, PedId}
+                box.Text = ""
+            Next
+        Finally
+            ' Closing the connection also closes the reader, on every path.
+            connection.Close()
         End Try
 
     End Sub
@@ -130,13 +139,17 @@ Public Class scanner
             RowsAffected = sqlCommand.ExecuteNonQuery
             connection.Close()
             ' This is reached only after the insert succeeds, so on a SqlException the entries
-            ' stay on screen for another attempt.
+            ' stay on screen for another attempt, and a message says the row was not stored.
             ClearText()
 
         Catch ex As SqlException
             Dim sqlerrors As SqlException = ex
+            MessageBox.Show(sqlerrors.Message, "sqldatasave")
         Catch ex As DataException
             Dim generalerror As DataException = ex
+            MessageBox.Show(generalerror.Message, "sqldatasave")
+        Finally
+            connection.Close()
         End Try
 
 

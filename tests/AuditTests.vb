@@ -79,11 +79,25 @@ Public Class AuditTests
         Dim barcode As String = ScanDelivery(form.DrawData)
         form.AuditData.Text = "5"
         WithSetting("AuditConnectionString", "Data Source=127.0.0.1,9;Connect Timeout=2", Sub() PressEnter(form))
+        Assert.Single(Messages)
         Assert.Equal(barcode, form.BarcodeData.Text)
         Assert.Equal("SAVE/CANCEL", Menu(form))
         PressEnter(form)
         Assert.Equal({barcode, "5"}, Assert.Single(Sql("SELECT basedraw_id, audited_draw FROM liveaudit WHERE basedraw_id = @p0", barcode)))
         Assert.Equal("", form.BarcodeData.Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NullColumnReadsEmptyAndFailedLookupSaysWhyAndKeepsNoEarlierDelivery()
+        Dim form As New audit()
+        form.Show()
+        Dim barcode As String = ScanNullColumns(form.DrawData)
+        Assert.Equal({barcode, "2026-12-14", "", "", "", "7", ""}, Boxes(form))
+        Dim unreached As String = ScanUnreached("AuditConnectionString", form.BarcodeData)
+        Assert.Single(Messages)
+        Assert.Equal({unreached, "", "", "", "", "", ""}, Boxes(form))
+        Assert.Equal("READ AGAIN/CANCEL", Menu(form))
         form.Close()
     End Sub
 

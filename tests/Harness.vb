@@ -30,6 +30,10 @@ Public Module Harness
         SyncLock Messages
             Messages.Clear()
         End SyncLock
+        ' A form that a failed test left open would take this test's scans too.
+        For Each leftover As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            leftover.Close()
+        Next
         If Server IsNot Nothing Then Return
         Console.SetIn(New ScanInput())
         ' Mono reads the settings from the host's own config, so the test's App.config is copied in.
@@ -155,6 +159,26 @@ Public Module Harness
         AddDelivery(barcode)
         Scan(barcode)
         Assert.True(WaitFor(Function() drawBox.Text <> ""))
+        Return barcode
+    End Function
+
+    '''<summary>Adds a delivery with only a draw and a date, NULL elsewhere, and scans it.</summary>
+    Public Function ScanNullColumns(ByVal drawBox As TextBox) As String
+        Dim barcode As String = NewBarcode()
+        Sql("INSERT INTO livescannerdata (basedraw_id, drw, DeliveryDate) VALUES (@p0, '7', '2026-12-14')", barcode)
+        Scan(barcode)
+        Assert.True(WaitFor(Function() drawBox.Text = "7"))
+        Return barcode
+    End Function
+
+    '''<summary>Scans a new barcode while the named connection string points at no server.</summary>
+    Public Function ScanUnreached(ByVal connectionSetting As String, ByVal barcodeBox As TextBox) As String
+        Dim barcode As String = NewBarcode()
+        WithSetting(connectionSetting, "Data Source=127.0.0.1,9;Connect Timeout=2",
+            Sub()
+                Scan(barcode)
+                Assert.True(WaitFor(Function() barcodeBox.Text = barcode))
+            End Sub)
         Return barcode
     End Function
 

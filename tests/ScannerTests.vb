@@ -78,11 +78,25 @@ Public Class ScannerTests
         Dim barcode As String = ScanDelivery(form.DrawData)
         form.ReturnData.Text = "4"
         WithSetting("ScannerConnectionString", "Data Source=127.0.0.1,9;Connect Timeout=2", Sub() form.MenuItem1.PerformClick())
+        Assert.Single(Messages)
         Assert.Equal(barcode, form.BarcodeData.Text)
         Assert.Equal("SAVE/CANCEL", Menu(form))
         PressEnter(form)
         Assert.Equal({barcode, "4", ""}, Assert.Single(Sql("SELECT BASEDRAW_ID, [RETURN], DAMAGE FROM RETURNS WHERE BASEDRAW_ID = @p0", barcode)))
         Assert.Equal("", form.BarcodeData.Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NullColumnReadsEmptyAndFailedLookupSaysWhyAndKeepsNoEarlierDelivery()
+        Dim form As New scanner()
+        form.Show()
+        Dim barcode As String = ScanNullColumns(form.DrawData)
+        Assert.Equal({barcode, "2026-12-14", "", "", "", "7", "", ""}, Boxes(form))
+        Dim unreached As String = ScanUnreached("ScannerConnectionString", form.BarcodeData)
+        Assert.Single(Messages)
+        Assert.Equal({unreached, "", "", "", "", "", "", ""}, Boxes(form))
+        Assert.Equal("READ AGAIN/CANCEL", Menu(form))
         form.Close()
     End Sub
 
