@@ -189,13 +189,13 @@ Public Class audit
             myReader.Actions.Enable()
             myReadNotifyHander = AddressOf MyReader_ReadNotify
         Catch ex As InvalidRequestException
-            MessageBox.Show("InitReader\nInvalid Operation\n" + ex.Message)
+            MessageBox.Show("InitReader" + vbLf + "Invalid Operation" + vbLf + ex.Message)
             Return False
         Catch ex As OperationFailureException
-            MessageBox.Show("InitReader\nOperation Failure" + ex.Message)
+            MessageBox.Show("InitReader" + vbLf + "Operation Failure" + ex.Message)
             Return False
         Catch ex As UnimplementedFunctionException
-            MessageBox.Show("InitReader\nUnimplemented Function" + ex.Message)
+            MessageBox.Show("InitReader" + vbLf + "Unimplemented Function" + ex.Message)
             Return False
         End Try
         myActivateHandler = AddressOf ReaderForm_Activated
@@ -221,11 +221,11 @@ Public Class audit
                 myReader.Dispose()
                 myReader = Nothing
             Catch ex As InvalidRequestException
-                MessageBox.Show("InitReader\nInvalid Operation\n" + ex.Message)
+                MessageBox.Show("InitReader" + vbLf + "Invalid Operation" + vbLf + ex.Message)
             Catch ex As OperationFailureException
-                MessageBox.Show("InitReader\nOperation Failure" + ex.Message)
+                MessageBox.Show("InitReader" + vbLf + "Operation Failure" + ex.Message)
             Catch ex As UnimplementedFunctionException
-                MessageBox.Show("InitReader\nUnimplemented Function" + ex.Message)
+                MessageBox.Show("InitReader" + vbLf + "Unimplemented Function" + ex.Message)
             End Try
         End If
 
@@ -247,13 +247,13 @@ Public Class audit
             ' Submit a read.
             myReader.Actions.Read(myReaderData)
         Catch ex As UnimplementedFunctionException
-            MessageBox.Show("StartRead\nUnimplemented Function\n" + ex.Message)
+            MessageBox.Show("StartRead" + vbLf + "Unimplemented Function" + vbLf + ex.Message)
         Catch ex As InvalidIndexerException
-            MessageBox.Show("StartRead\nInvalid Indexer\n" + ex.Message)
+            MessageBox.Show("StartRead" + vbLf + "Invalid Indexer" + vbLf + ex.Message)
         Catch ex As OperationFailureException
-            MessageBox.Show("StopRead\nOperation Failure\nResult = 0x" + ex.Result.ToString("X8") + "\n" + ex.Message)
+            MessageBox.Show("StopRead" + vbLf + "Operation Failure" + vbLf + "Result = 0x" + ex.Result.ToString("X8") + vbLf + ex.Message)
         Catch ex As InvalidRequestException
-            MessageBox.Show("StartRead\nInvalid Request\n" + ex.Message)
+            MessageBox.Show("StartRead" + vbLf + "Invalid Request" + vbLf + ex.Message)
         End Try
     End Sub
 
@@ -267,11 +267,11 @@ Public Class audit
             ' Flush cancels the read that StartRead submitted.
             myReader.Actions.Flush()
         Catch ex As UnimplementedFunctionException
-            MessageBox.Show("StartRead\nUnimplemented Function\n" + ex.Message)
+            MessageBox.Show("StartRead" + vbLf + "Unimplemented Function" + vbLf + ex.Message)
         Catch ex As InvalidRequestException
-            MessageBox.Show("StartRead\nInvalid Request\n" + ex.Message)
+            MessageBox.Show("StartRead" + vbLf + "Invalid Request" + vbLf + ex.Message)
         Catch ex As OperationFailureException
-            MessageBox.Show("StopRead\nOperation Failure\nResult = 0x" + ex.Result.ToString("X8") + "\n" + ex.Message)
+            MessageBox.Show("StopRead" + vbLf + "Operation Failure" + vbLf + "Result = 0x" + ex.Result.ToString("X8") + vbLf + ex.Message)
         End Try
     End Sub
  
@@ -290,7 +290,7 @@ Public Class audit
             Case Else
                 Beep()
                 ' The result code is shown as 8 hex digits; for example, 255 becomes 000000FF.
-                Dim msg As String = "Read Failed\nResult = " + CInt(ReaderData.Result).ToString("X8")
+                Dim msg As String = "Read Failed" + vbLf + "Result = " + CInt(ReaderData.Result).ToString("X8")
                 MessageBox.Show(msg, "ReadNotify")
         End Select
     End Sub

@@ -243,15 +243,15 @@ Public Class scanner
                 ' Create a read notification handler
                 MyReadNotifyHander = New EventHandler(AddressOf MyReader_ReadNotify)
             Catch ex As Symbol.Exceptions.InvalidRequestException
-                MessageBox.Show("InitReader\nInvalid Operation\n" & ex.Message)
+                MessageBox.Show("InitReader" & vbLf & "Invalid Operation" & vbLf & ex.Message)
                 InitRead = False
                 Exit Function
             Catch ex As Symbol.Exceptions.OperationFailureException
-                MessageBox.Show("InitReader\nOperation Failure" & ex.Message)
+                MessageBox.Show("InitReader" & vbLf & "Operation Failure" & ex.Message)
                 InitRead = False
                 Exit Function
             Catch ex As Symbol.Exceptions.UnimplementedFunctionException
-                MessageBox.Show("InitReader\nUnimplemented Function" & ex.Message)
+                MessageBox.Show("InitReader" & vbLf & "Unimplemented Function" & ex.Message)
                 InitRead = False
                 Exit Function
             End Try
@@ -286,13 +286,13 @@ Public Class scanner
                 ' calls TermReader and then Close, and OnClosing calls it again.
                 MyReader = Nothing
             Catch ex As Symbol.Exceptions.InvalidRequestException
-                MessageBox.Show("InitReader\nInvalid Operation\n" & ex.Message)
+                MessageBox.Show("InitReader" & vbLf & "Invalid Operation" & vbLf & ex.Message)
 
             Catch ex As Symbol.Exceptions.OperationFailureException
-                MessageBox.Show("InitReader\nOperation Failure" & ex.Message)
+                MessageBox.Show("InitReader" & vbLf & "Operation Failure" & ex.Message)
 
             Catch ex As Symbol.Exceptions.UnimplementedFunctionException
-                MessageBox.Show("InitReader\nUnimplemented Function" & ex.Message)
+                MessageBox.Show("InitReader" & vbLf & "Unimplemented Function" & ex.Message)
 
             End Try
         End If
@@ -318,18 +318,18 @@ Public Class scanner
             MyReader.Actions.Read(MyReaderData)
 
         Catch ex As Symbol.Exceptions.UnimplementedFunctionException
-            MessageBox.Show("StartRead\nUnimplemented Function\n" & _
+            MessageBox.Show("StartRead" & vbLf & "Unimplemented Function" & vbLf & _
               ex.Message)
 
         Catch ex As Symbol.Exceptions.InvalidIndexerException
-            MessageBox.Show("StartRead\nInvalid Indexer\n" & ex.Message)
+            MessageBox.Show("StartRead" & vbLf & "Invalid Indexer" & vbLf & ex.Message)
 
         Catch ex As Symbol.Exceptions.OperationFailureException
-            MessageBox.Show("StopRead\nOperation Failure\n" & _
-              "Result = 0x" & ex.Result.ToString("X8") & "\n" & ex.Message)
+            MessageBox.Show("StopRead" & vbLf & "Operation Failure" & vbLf & _
+              "Result = 0x" & ex.Result.ToString("X8") & vbLf & ex.Message)
 
         Catch ex As Symbol.Exceptions.InvalidRequestException
-            MessageBox.Show("StartRead\nInvalid Request\n" & _
+            MessageBox.Show("StartRead" & vbLf & "Invalid Request" & vbLf & _
               ex.Message)
         End Try
     End Sub
@@ -344,16 +344,16 @@ Public Class scanner
             ' Flush the reader, terminates all pending actions
             MyReader.Actions.Flush()
         Catch ex As Symbol.Exceptions.UnimplementedFunctionException
-            MessageBox.Show("StartRead\nUnimplemented Function\n" & _
+            MessageBox.Show("StartRead" & vbLf & "Unimplemented Function" & vbLf & _
               ex.Message)
 
         Catch ex As Symbol.Exceptions.InvalidRequestException
-            MessageBox.Show("StartRead\nInvalid Request\n" & _
+            MessageBox.Show("StartRead" & vbLf & "Invalid Request" & vbLf & _
               ex.Message)
 
         Catch ex As Symbol.Exceptions.OperationFailureException
-            MessageBox.Show("StopRead\nOperation Failure\n" & _
-              "Result = 0x" & ex.Result.ToString("X8") & "\n" & _
+            MessageBox.Show("StopRead" & vbLf & "Operation Failure" & vbLf & _
+              "Result = 0x" & ex.Result.ToString("X8") & vbLf & _
               ex.Message)
         End Try
     End Sub
@@ -381,7 +381,7 @@ Public Class scanner
             Case Else
                 Beep()
                 Dim MessageString As String = _
-                  "Read Failed\nResult = " & _
+                  "Read Failed" & vbLf & "Result = " & _
                   CInt(TheReaderData.Result).ToString("X8")
                 MessageBox.Show(MessageString, "ReadNotify")
         End Select
