@@ -126,21 +126,24 @@ Public Class Form1
         If StatusBar1.Text = nCheck Then 'Yellow
             If QuickInternetCheck() = True Then
                 StatusBar2.Text = "Connected"
+                ScannerForm.Show()
             ElseIf OpenInternetCon() = True Then
                 StatusBar2.Text = "Connected"
+                ScannerForm.Show()
             Else
                 StatusBar2.Text = "Disconnected"
-                ScannerForm.Dispose()
+                ScannerForm.Hide()
             End If
         ElseIf StatusBar1.Text = nGoodConn Then 'Green
             If OpenInternetCon() = True Then
                 StatusBar2.Text = "Connected"
                 StatusBar1.Text = 0
+                ScannerForm.Show()
             Else
                 StatusBar2.Text = "Disconnected"
                 StatusBar1.Text = 0
-                ' On failure the Scanner button itself is disposed, not just hidden.
-                ScannerForm.Dispose()
+                ' On failure the Scanner button is hidden until a later check connects again.
+                ScannerForm.Hide()
             End If
 
         End If
