@@ -78,7 +78,7 @@ Public Class AuditTests
         form.Show()
         Dim barcode As String = ScanDelivery(form.DrawData)
         form.AuditData.Text = "5"
-        WithSetting("AuditConnectionString", "Data Source=127.0.0.1,9;Connect Timeout=2", Sub() PressEnter(form))
+        WithSetting("AuditConnectionString", NoServer, Sub() PressEnter(form))
         Assert.Single(Messages)
         Assert.Equal(barcode, form.BarcodeData.Text)
         Assert.Equal("SAVE/CANCEL", Menu(form))

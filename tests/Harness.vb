@@ -17,6 +17,8 @@ Public Module Harness
     Private ReadOnly Scans As New BlockingCollection(Of String)
     Public ReadOnly Messages As New List(Of String)
     Private Server As Process
+    ''' <summary>A connection string to a port where no server listens.</summary>
+    Public Const NoServer As String = "Data Source=127.0.0.1,9;Connect Timeout=2"
 
     Friend ReadOnly Property Settings As Global.pelrilin.My.MySettings
         Get
@@ -174,7 +176,7 @@ Public Module Harness
     '''<summary>Scans a new barcode while the named connection string points at no server.</summary>
     Public Function ScanUnreached(ByVal connectionSetting As String, ByVal barcodeBox As TextBox) As String
         Dim barcode As String = NewBarcode()
-        WithSetting(connectionSetting, "Data Source=127.0.0.1,9;Connect Timeout=2",
+        WithSetting(connectionSetting, NoServer,
             Sub()
                 Scan(barcode)
                 Assert.True(WaitFor(Function() barcodeBox.Text = barcode))

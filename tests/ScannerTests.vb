@@ -77,7 +77,7 @@ Public Class ScannerTests
         form.Show()
         Dim barcode As String = ScanDelivery(form.DrawData)
         form.ReturnData.Text = "4"
-        WithSetting("ScannerConnectionString", "Data Source=127.0.0.1,9;Connect Timeout=2", Sub() form.MenuItem1.PerformClick())
+        WithSetting("ScannerConnectionString", NoServer, Sub() form.MenuItem1.PerformClick())
         Assert.Single(Messages)
         Assert.Equal(barcode, form.BarcodeData.Text)
         Assert.Equal("SAVE/CANCEL", Menu(form))
