@@ -68,15 +68,13 @@ Public Class audit
         ' A failed lookup says why and empties the looked-up fields, so nothing of an earlier
         ' delivery can be saved with this barcode; the empty DrawData offers READ AGAIN.
         Catch sqlError As SqlException
-            Dim sqlEX As SqlException = sqlError
-            MessageBox.Show(sqlEX.Message, "databasedataread")
+            MessageBox.Show(sqlError.Message, "databasedataread")
             For Each box As TextBox In {DateData, TimeData, LocationData, DrawData, AddressData}
                 box.Text = ""
             Next
 
         Catch ex As DataException
-            Dim dataError As DataException = ex
-            MessageBox.Show(dataError.Message, "databasedataread")
+            MessageBox.Show(ex.Message, "databasedataread")
             For Each box As TextBox In {DateData, TimeData, LocationData, DrawData, AddressData}
                 box.Text = ""
             Next
@@ -119,12 +117,10 @@ Public Class audit
             ' filled, so SAVE can be pressed again, and a message says the audit was not saved.
             ClearText()
         Catch sqlError As SqlException
-            Dim sqlEX As SqlException = sqlError
-            MessageBox.Show(sqlEX.Message, "sqldatasave")
+            MessageBox.Show(sqlError.Message, "sqldatasave")
 
         Catch ex As DataException
-            Dim dataError As DataException = ex
-            MessageBox.Show(dataError.Message, "sqldatasave")
+            MessageBox.Show(ex.Message, "sqldatasave")
         Finally
             cnnDB.Close()
         End Try

@@ -83,14 +83,12 @@ Public Class scanner
         ' A failed lookup says why and empties the looked-up boxes, so nothing of an earlier
         ' delivery stays beside this barcode; the empty DrawData offers READ AGAIN.
         Catch ex As SqlException
-            Dim SQLerror As SqlException = ex
-            MessageBox.Show(SQLerror.Message, "databasedataread")
+            MessageBox.Show(ex.Message, "databasedataread")
             For Each box As TextBox In {DateData, TimeData, LocationData, DrawData, AddressData, PedId}
                 box.Text = ""
             Next
         Catch ex As Exception
-            Dim generalerror As Exception = ex
-            MessageBox.Show(generalerror.Message, "databasedataread")
+            MessageBox.Show(ex.Message, "databasedataread")
             For Each box As TextBox In {DateData, TimeData, LocationData, DrawData, AddressData, PedId}
                 box.Text = ""
             Next
@@ -143,11 +141,9 @@ Public Class scanner
             ClearText()
 
         Catch ex As SqlException
-            Dim sqlerrors As SqlException = ex
-            MessageBox.Show(sqlerrors.Message, "sqldatasave")
+            MessageBox.Show(ex.Message, "sqldatasave")
         Catch ex As DataException
-            Dim generalerror As DataException = ex
-            MessageBox.Show(generalerror.Message, "sqldatasave")
+            MessageBox.Show(ex.Message, "sqldatasave")
         Finally
             connection.Close()
         End Try
