@@ -374,11 +374,11 @@ Public Class audit
         TextBoxesValidation()  ' FIRES TEXT VALIDATION EVERY TIME WITHIN THE DRAW FIELD
     End Sub
 
-    Private Sub ReturnData_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AuditData.TextChanged
+    Private Sub AuditData_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AuditData.TextChanged
         TextBoxesValidation() 'FIRES TEXT VALIDATION EVERY TIME WITHIN THE AUDIT DRAW FIELD
     End Sub
 
-    Private Sub scanner_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub audit_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles MyBase.KeyDown
         ' Enter runs the same caption-driven actions as MenuItem1.
         If e.KeyCode = Keys.Enter Then 'ACTIVATES THE SCANNER BY PULLING THE TRIGGER
             If MenuItem1.Text = "READ AGAIN" Then
