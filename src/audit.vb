@@ -334,7 +334,7 @@ Public Class audit
     End Sub
 
     Private Sub TextBoxesValidation()
-        Dim barcodetxt1 As String = ""            ' KEEPS THE MENU BLANK UNTIL IT IS CALLED
+        Dim menublank As String = ""              ' KEEPS THE MENU BLANK UNTIL IT IS CALLED
         Dim menuread As String = "READ AGAIN"     ' MENU BUTTON READ AGAIN
         Dim menusave As String = "SAVE"           ' MENU BUTTON SAVE
         Dim menucancel As String = "CANCEL"       ' MENU BUTTON CANCEL
@@ -345,7 +345,7 @@ Public Class audit
         ' other combination, such as a draw without a barcode, matches no branch and leaves both
         ' menu captions as they were.
         If BarcodeData.Text = Nothing And DrawData.Text = Nothing And AuditData.Text = Nothing Then
-            MenuItem1.Text = barcodetxt1
+            MenuItem1.Text = menublank
             MenuItem2.Text = menuclose
 
         ElseIf BarcodeData.Text <> Nothing And DrawData.Text = Nothing And AuditData.Text = Nothing Then    '  IF BARCODE IS READ BARCODE TEXTFIELD > 0
@@ -356,7 +356,7 @@ Public Class audit
             ' When a draw was found but no audited draw has been entered yet, MenuItem1 is blank.
             ' Neither the menu nor the Enter key does anything until the worker types into
             ' AuditData.
-            MenuItem1.Text = barcodetxt1                             ' NOW MENU WILL GO BLANK AS NO BUTTON CAN BE PRESSED AT THIS POINT'
+            MenuItem1.Text = menublank                               ' NOW MENU WILL GO BLANK AS NO BUTTON CAN BE PRESSED AT THIS POINT'
             MenuItem2.Text = menucancel                              ' CANCEL MENU WILL CLEAR OUT THE FIELDS
 
         ElseIf BarcodeData.Text <> Nothing And DrawData.Text <> Nothing And AuditData.Text <> Nothing Then

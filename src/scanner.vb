@@ -431,7 +431,7 @@ Public Class scanner
     End Sub
 
     Private Sub TextBoxesValidation()
-        Dim SAVE_TEXT As String = ""
+        Dim BLANK_TEXT As String = ""
         Dim READ_TEXT As String = "READ AGAIN"
         Dim SAVE As String = "SAVE"
         Dim CANCEL As String = "CANCEL"
@@ -440,9 +440,9 @@ Public Class scanner
         ' "is empty". Combinations not listed, such as a return entered with no barcode, leave
         ' both menu texts unchanged.
         If ((BarcodeData.Text = Nothing) And (DrawData.Text = Nothing) And (ReturnData.Text = Nothing)) Then
-            ' SAVE_TEXT is empty, so the left item shows blank and neither the click nor the Enter
+            ' BLANK_TEXT is empty, so the left item shows blank and neither the click nor the Enter
             ' handler matches it, which makes it do nothing.
-            MenuItem1.Text = SAVE_TEXT
+            MenuItem1.Text = BLANK_TEXT
             MenuItem3.Text = CLOSE_TEXT
         ElseIf ((BarcodeData.Text <> Nothing) And (DrawData.Text = Nothing) And (ReturnData.Text = Nothing)) Then
             ' A barcode with no draw means the lookup filled nothing, so the left item offers
@@ -451,7 +451,7 @@ Public Class scanner
             MenuItem3.Text = CANCEL
         ElseIf ((BarcodeData.Text <> Nothing) And (DrawData.Text <> Nothing) And (ReturnData.Text = Nothing)) Then
             ' A draw without a return count still blanks SAVE, so a save needs ReturnData filled.
-            MenuItem1.Text = SAVE_TEXT
+            MenuItem1.Text = BLANK_TEXT
             MenuItem3.Text = CANCEL
         ElseIf ((BarcodeData.Text <> Nothing) And (DrawData.Text <> Nothing) And (ReturnData.Text <> Nothing)) Then
             MenuItem1.Text = SAVE
