@@ -170,8 +170,6 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim Notscanned As New Form2
-
         Form2.Show()
     End Sub
 
